@@ -5,7 +5,7 @@ Public Class SysSessions
 	''' live sessions stored under the old name; reordering members has no effect.
 	''' </summary>
 	Public Enum Sessions
-		login_Url ' 登入']入口位置
+		login_Url ' 登入入口位置
 		login_Alias ' 登入帳號
 		login_Pwd ' 登入密碼
 
@@ -37,7 +37,7 @@ Public Class SysSessions
 		default_Level ' 帳號層級
 		default_Group ' 所屬組別,英文別名
 
-		Work_LoginUrl ' 登入']入口位置
+		Work_LoginUrl ' 登入['/Work/']入口位置
 		default_UnitNo ' 單位代碼
 
 		Default_AgentNo ' 廠商編號
